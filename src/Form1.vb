@@ -1013,12 +1013,12 @@ Public Class Form1
         c.url = url
         c.do_GET(c, "", "", False, False)
         If c.html <> "" Then
-            Dim xml_from_robots_file As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )[\w\W]*?\.xml\.gz")
+            Dim xml_from_robots_file As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )\S*?\.xml\.gz")
             For Each item As String In xml_from_robots_file
                 listof_xml.Add(item)
                 sitemaps += 1
             Next
-            Dim xml_from_robots_file2 As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )[\w\W]*?\.xml")
+            Dim xml_from_robots_file2 As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )\S*?\.xml")
             For Each item As String In xml_from_robots_file2
                 If listof_xml.Contains(item & ".gz") = False Then
                     listof_xml.Add(item)

@@ -1,0 +1,28 @@
+Imports WebsiteDownloader
+
+Public Class DiscoveryTests
+    <Fact>
+    Public Sub RobotsFileNamesXmlAndGzSitemaps()
+        Using site As New TestSite, f As New Form1
+            site("/robots.txt") = "User-agent: *" & vbCrLf & "Sitemap: {root}pages.xml" & vbCrLf & "Disallow: /private/" & vbCrLf & "Sitemap: {root}news.xml.gz" & vbCrLf
+            Assert.Equal(2, CInt(Run(f, "Try_Robots_file", site.Root)))
+            Assert.Equal({site.Root & "news.xml.gz", site.Root & "pages.xml"}, Field(f, "listof_xml"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FetchGivesStatusOnFailureAndTextOfGzipBody()
+        Using site As New TestSite
+            site.Pages("/sitemap.xml.gz") = TestSite.Gzip("<urlset><url><loc>x</loc></url></urlset>")
+            Dim c As New httpcontainer
+            c.url = site.Root & "missing.html"
+            Assert.Same(c, c.do_GET(c, "", "", True, False))
+            Assert.Equal("", c.html)
+            Assert.Equal(404, c.response)
+            c.url = site.Root & "sitemap.xml.gz"
+            c.do_GET(c, "", "", False, False)
+            Assert.Contains("<urlset>", c.html)
+            Assert.Equal(200, c.response)
+        End Using
+    End Sub
+End Class
