@@ -96,6 +96,7 @@ Public Class Form1
 
         If sitemaps < 1 Then
             WriteLine("Looking for sitemap.xml or sitemap.xml.gz", 1)
+            sitemaps = 0
             Dim c As New httpcontainer
             c.url = Domain & "sitemap.xml"
             c = c.do_GET(c, "", "", False, False)
@@ -352,7 +353,7 @@ Public Class Form1
                         node.SetAttributeValue(ParamName, url)
                     Else
                         If url.ToLower.IndexOf("://") = -1 Then
-                            url = page_url & url
+                            url = page_url.Substring(0, page_url.LastIndexOf("/") + 1) & url
                         End If
 
                         'IS IT EXTERNAL
@@ -389,14 +390,14 @@ Public Class Form1
     End Sub
     ''' <summary>
     ''' Both paths are made absolute before comparing, so ".." segments are resolved first. The
-    ''' trailing "\" on root keeps "C:\out\site2\x" from matching root "C:\out\site". Any exception
-    ''' from GetFullPath (bad characters, too long) returns False, and the caller then treats the
-    ''' path as outside.
+    ''' trailing separator ("\" on Windows) on root keeps "C:\out\site2\x" from matching root
+    ''' "C:\out\site". Any exception from GetFullPath (bad characters, too long) returns False, and
+    ''' the caller then treats the path as outside.
     ''' </summary>
     Private Function IsInsideFolder(ByVal baseFolder As String, ByVal target As String) As Boolean
         Try
             Dim root As String = System.IO.Path.GetFullPath(baseFolder)
-            If root.EndsWith("\") = False Then root &= "\"
+            If root.EndsWith(System.IO.Path.DirectorySeparatorChar) = False Then root &= System.IO.Path.DirectorySeparatorChar
             Dim full As String = System.IO.Path.GetFullPath(target)
             Return full.StartsWith(root, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception

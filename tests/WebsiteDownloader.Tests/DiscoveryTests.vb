@@ -25,4 +25,18 @@ Public Class DiscoveryTests
             Assert.Equal(200, c.response)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub WithoutRobotsFileSitemapXmlThenGzIsUsed()
+        Using site As New TestSite, gzsite As New TestSite, f As New Form1
+            site("/sitemap.xml") = "<?xml version=""1.0""?><urlset></urlset>"
+            gzsite.Pages("/sitemap.xml.gz") = TestSite.Gzip("<urlset></urlset>")
+            Run(f, "GetListofURLS", site.Root, "")
+            Run(f, "GetListofURLS", gzsite.Root, "")
+            Flush(f)
+            Assert.Equal({site.Root & "sitemap.xml", gzsite.Root & "sitemap.xml.gz"}, Field(f, "listof_xml"))
+            Assert.Contains("Could not load robots.txt", f.RichTextBox3.Text)
+            Assert.True(f.Timer_threadstarter.Enabled)
+        End Using
+    End Sub
 End Class

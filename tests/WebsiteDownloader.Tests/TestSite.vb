@@ -6,8 +6,9 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' A small site served on 127.0.0.1 for one test: path to body, 404 for anything else. It also
-''' answers as a proxy on ProxyPorts, so every request is recorded as "port target".
+''' A small site served on 127.0.0.1 for one test: path to body, 404 for anything else. Proxies on
+''' ProxyPorts answer "GET http://host/path" from the same pages. Every request is recorded as
+''' "port target".
 ''' </summary>
 Public Class TestSite
     Implements IDisposable
@@ -17,18 +18,35 @@ Public Class TestSite
     Public ReadOnly Requests As New List(Of String)
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N"))
     Private ReadOnly listener As New HttpListener
+    Private ReadOnly proxyListeners As New List(Of TcpListener)
 
     Public Sub New(Optional proxies As Integer = 0)
         Root = "http://127.0.0.1:" & FreePort() & "/"
         listener.Prefixes.Add(Root)
-        For i = 1 To proxies
-            ProxyPorts.Add(FreePort())
-            listener.Prefixes.Add("http://127.0.0.1:" & ProxyPorts.Last & "/")
-        Next
         listener.Start()
         listener.BeginGetContext(AddressOf Serve, Nothing)
+        For i = 1 To proxies
+            Dim proxy As New TcpListener(IPAddress.Loopback, 0)
+            proxy.Start()
+            proxyListeners.Add(proxy)
+            ProxyPorts.Add(CType(proxy.LocalEndpoint, IPEndPoint).Port)
+            proxy.BeginAcceptTcpClient(AddressOf Relay, proxy)
+        Next
         Directory.CreateDirectory(Folder)
     End Sub
+
+    ''' <summary>
+    ''' The folder the program names after the domain: "127.0.0.1:port/" becomes "127.0.0.1port".
+    ''' </summary>
+    Public ReadOnly Property DomainName As String
+        Get
+            Return Root.Substring(7).Replace(":", "").TrimEnd("/"c)
+        End Get
+    End Property
+
+    Public Function Saved(ParamArray parts As String()) As String
+        Return Path.Combine({Folder, DomainName}.Concat(parts).ToArray)
+    End Function
 
     Default Public WriteOnly Property Page(path As String) As String
         Set(value As String)
@@ -60,20 +78,49 @@ Public Class TestSite
         Catch
             Return
         End Try
-        SyncLock Requests
-            Requests.Add(ctx.Request.LocalEndPoint.Port & " " & ctx.Request.RawUrl)
-        End SyncLock
-        Dim body As Byte() = Nothing
-        If Pages.TryGetValue(ctx.Request.Url.AbsolutePath, body) Then
-            ctx.Response.OutputStream.Write(body, 0, body.Length)
-        Else
+        Dim body As Byte() = Find(ctx.Request.LocalEndPoint.Port, ctx.Request.RawUrl)
+        If body Is Nothing Then
             ctx.Response.StatusCode = 404
+        Else
+            ctx.Response.OutputStream.Write(body, 0, body.Length)
         End If
         ctx.Response.Close()
     End Sub
 
+    Private Sub Relay(ar As IAsyncResult)
+        Dim proxy As TcpListener = ar.AsyncState
+        Dim client As TcpClient
+        Try
+            client = proxy.EndAcceptTcpClient(ar)
+            proxy.BeginAcceptTcpClient(AddressOf Relay, proxy)
+        Catch
+            Return
+        End Try
+        Using client
+            Dim reader As New StreamReader(client.GetStream)
+            Dim target As String = reader.ReadLine.Split(" "c)(1)
+            Do While reader.ReadLine <> ""
+            Loop
+            Dim body As Byte() = Find(CType(proxy.LocalEndpoint, IPEndPoint).Port, target)
+            Dim head As Byte() = Encoding.ASCII.GetBytes(If(body Is Nothing, "HTTP/1.1 404 Not Found", "HTTP/1.1 200 OK") & vbCrLf &
+                "Content-Length: " & If(body Is Nothing, 0, body.Length) & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+            client.GetStream.Write(head, 0, head.Length)
+            If body IsNot Nothing Then client.GetStream.Write(body, 0, body.Length)
+        End Using
+    End Sub
+
+    Private Function Find(port As Integer, target As String) As Byte()
+        SyncLock Requests
+            Requests.Add(port & " " & target)
+        End SyncLock
+        Dim body As Byte() = Nothing
+        Pages.TryGetValue(New Uri(New Uri(Root), target).AbsolutePath, body)
+        Return body
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         listener.Close()
+        proxyListeners.ForEach(Sub(p) p.Stop())
         Try
             Directory.Delete(Folder, True)
         Catch
@@ -91,7 +138,7 @@ Public Module FormAccess
         Return f.GetType.GetMethod(name, Flags).Invoke(f, args)
     End Function
 
-    Public Function Tick(f As Object, name As String) As Object
+    Public Function Fire(f As Object, name As String) As Object
         Return Run(f, name, f, EventArgs.Empty)
     End Function
 
