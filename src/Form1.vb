@@ -188,7 +188,7 @@ Public Class Form1
                 Do Until path = ""
                     If path.Substring(0, 1) = "/" Then path = path.Substring(1, path.Length - 1)
                     Dim i As Integer = path.IndexOf("/")
-                    If i > 1 Then
+                    If i > 0 Then
                         Dim rootfd As String = path.Substring(0, i)
                         ' Each folder taken from the URL must resolve inside the domain folder. If
                         ' one does not, outside is set and nothing is saved for this URL.
@@ -663,7 +663,7 @@ Public Class Form1
 
                 Dim proxy As String = ""
                 If listof_proxies.Count > 0 Then
-                    ' Proxies are used in turn. The index wraps before use here and after use in
+                    ' Proxies are used in turn. The index wraps before use, as in Button1_Click and
                     ' Timer1_Tick.
                     If proxy_num = listof_proxies.Count Then proxy_num = 0
                     proxy = listof_proxies.Item(proxy_num)
@@ -1056,9 +1056,9 @@ Public Class Form1
                 listof_xml.RemoveAt(0)
                 Dim proxy As String = ""
                 If listof_proxies.Count > 0 Then
+                    If proxy_num = listof_proxies.Count Then proxy_num = 0
                     proxy = listof_proxies.Item(proxy_num)
                     proxy_num += 1
-                    If proxy_num = listof_proxies.Count Then proxy_num = 0
                 End If
                 Dim siteThread As New Thread(Sub() crawl_thread(url, proxy)) 'pass your parameter
                 siteThread.IsBackground = True

@@ -94,4 +94,35 @@ Public Class DownloadTests
             Assert.True(File.Exists(Path.Combine(site.Folder, "proxied.test", "two.html")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PageInOneLetterFolderIsSavedWhereItsLinkPoints()
+        Using site As New TestSite, f As New Form1
+            site("/") = "<html><body><a href=""p/1.html"">One</a></body></html>"
+            site("/p/1.html") = "<html>one</html>"
+            For Each page In {"", "p/1.html"}
+                Run(f, "scrape_thread", site.Root & page, site.Root, "", site.Folder & "\")
+            Next
+            Dim link As String = Text.RegularExpressions.Regex.Match(File.ReadAllText(site.Saved("index.html")), "href=""([^""]*)""").Groups(1).Value
+            Assert.Contains("one", File.ReadAllText(Path.Combine(site.Saved(), link)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OnlyProxyTakenByDownloadWebsiteFetchesTheSitemap()
+        Using site As New TestSite(proxies:=1), f As New Form1
+            Dim list As String = Path.Combine(site.Folder, "proxies.txt")
+            File.WriteAllText(list, "127.0.0.1:" & site.ProxyPorts(0))
+            Run(f, "loadproxies", list)
+            ' As above, the sitemap stands at a name only the proxy knows.
+            site("/robots.txt") = "Sitemap: http://proxied.test/sitemap.xml"
+            site("/sitemap.xml") = "<urlset></urlset>"
+            f.TextBox1.Text = site.Root
+            Fire(f, "Button1_Click")
+            WaitFor(Function() Field(f, "listof_xml").Count = 1)
+            Fire(f, "Timer1_Tick")
+            WaitFor(Function() CInt(Field(f, "cur_threads")) = 0)
+            Assert.Contains(site.ProxyPorts(0) & " http://proxied.test/sitemap.xml", site.Requests)
+        End Using
+    End Sub
 End Class
