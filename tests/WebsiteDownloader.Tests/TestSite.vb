@@ -167,3 +167,47 @@ Public Module FormAccess
         Assert.True(condition(), "timed out")
     End Sub
 End Module
+
+''' <summary>
+''' Answers the message boxes and dialogs that open while it lives, in order, by clicking the
+''' button with the given caption, from a timer on the UI thread (a modal loop still runs it).
+''' Shown holds each message box's text, or a dialog's title.
+''' </summary>
+Public Class Answers
+    Implements IDisposable
+    Public ReadOnly Shown As New List(Of String)
+    Private ReadOnly buttons As Queue(Of String)
+    Private ReadOnly answered As New List(Of Form) ' still open after their click; a dialog's form is shown again
+    Private WithEvents clock As New Windows.Forms.Timer With {.Interval = 50}
+
+    Public Sub New(ParamArray buttons As String())
+        Me.buttons = New Queue(Of String)(buttons)
+        clock.Start()
+    End Sub
+
+    Private Sub Answer(sender As Object, e As EventArgs) Handles clock.Tick
+        answered.RemoveAll(Function(closed) Not closed.Visible)
+        For Each open In Application.OpenForms.Cast(Of Form).ToList
+            If TypeOf open Is Form1 OrElse Not open.Visible OrElse answered.Contains(open) OrElse buttons.Count = 0 Then Continue For
+            answered.Add(open)
+            Dim text As FieldInfo = open.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Shown.Add(If(text Is Nothing, open.Text, text.GetValue(open)))
+            Dim caption As String = buttons.Dequeue
+            Dim controls As New Stack(Of Control)({open})
+            Do
+                Dim c As Control = controls.Pop
+                If TypeOf c Is Button AndAlso c.Text = caption Then
+                    CType(c, Button).PerformClick()
+                    Exit Do
+                End If
+                For Each child As Control In c.Controls
+                    controls.Push(child)
+                Next
+            Loop
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        clock.Dispose()
+    End Sub
+End Class
