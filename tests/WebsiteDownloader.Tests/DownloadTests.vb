@@ -111,9 +111,7 @@ Public Class DownloadTests
     <Fact>
     Public Sub OnlyProxyTakenByDownloadWebsiteFetchesTheSitemap()
         Using site As New TestSite(proxies:=1), f As New Form1
-            Dim list As String = Path.Combine(site.Folder, "proxies.txt")
-            File.WriteAllText(list, "127.0.0.1:" & site.ProxyPorts(0))
-            Run(f, "loadproxies", list)
+            Field(f, "listof_proxies").Add("127.0.0.1:" & site.ProxyPorts(0))
             ' As above, the sitemap stands at a name only the proxy knows.
             site("/robots.txt") = "Sitemap: http://proxied.test/sitemap.xml"
             site("/sitemap.xml") = "<urlset></urlset>"
