@@ -316,8 +316,7 @@ Public Class Form1
             End If
         End If
         '-------------------------------------------------------------------------------------------------
-        Dim c2 As New Object()
-        SyncLock c2
+        SyncLock [lock]
             total_Kbytes += x \ 1024
             cur_threads -= 1
         End SyncLock
@@ -651,9 +650,14 @@ Public Class Form1
             Button1.Text = "Pause"
             Button1.Enabled = True
             If cur_threads < max_threads Then
-                cur_threads = cur_threads + 1
-                Dim url_for_scraping As String = scraped_url_list.Item(0) 'Get url from queue
-                scraped_url_list.RemoveAt(0)
+                SyncLock [lock]
+                    cur_threads = cur_threads + 1
+                End SyncLock
+                Dim url_for_scraping As String
+                SyncLock listLock
+                    url_for_scraping = scraped_url_list.Item(0) 'Get url from queue
+                    scraped_url_list.RemoveAt(0)
+                End SyncLock
 
                 url_for_scraping = removeTrailingSpace(url_for_scraping) 'remove trailing spaces
 
@@ -716,7 +720,9 @@ Public Class Form1
         d.line = line
         d.newline = newline
         d.screen = screen
-        listof_Debug.Add(d)
+        SyncLock listof_Debug
+            listof_Debug.Add(d)
+        End SyncLock
     End Sub
     Private Sub Timer_debug_Tick(sender As Object, e As EventArgs) Handles Timer_debug.Tick
         output_debug_text()
@@ -725,11 +731,13 @@ Public Class Form1
     ''' One message is written per tick.
     ''' </summary>
     Private Sub output_debug_text()
-        If listof_Debug.Count > 0 Then
-            Dim path As debug_details = listof_Debug.Item(0)
-            listof_Debug.RemoveAt(0)
-            Write_toTextbox(path)
-        End If
+        SyncLock listof_Debug
+            If listof_Debug.Count > 0 Then
+                Dim path As debug_details = listof_Debug.Item(0)
+                listof_Debug.RemoveAt(0)
+                Write_toTextbox(path)
+            End If
+        End SyncLock
     End Sub
     Private Sub Write_toTextbox(ByVal newdebug As debug_details)
 
@@ -1014,18 +1022,20 @@ Public Class Form1
         c.url = url
         c.do_GET(c, "", "", False, False)
         If c.html <> "" Then
-            Dim xml_from_robots_file As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )\S*?\.xml\.gz")
-            For Each item As String In xml_from_robots_file
-                listof_xml.Add(item)
-                sitemaps += 1
-            Next
-            Dim xml_from_robots_file2 As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )\S*?\.xml")
-            For Each item As String In xml_from_robots_file2
-                If listof_xml.Contains(item & ".gz") = False Then
+            SyncLock listLock
+                Dim xml_from_robots_file As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )\S*?\.xml\.gz")
+                For Each item As String In xml_from_robots_file
                     listof_xml.Add(item)
                     sitemaps += 1
-                End If
-            Next
+                Next
+                Dim xml_from_robots_file2 As List(Of String) = extract_links(c.html, "(?<=Sitemap:\ )\S*?\.xml")
+                For Each item As String In xml_from_robots_file2
+                    If listof_xml.Contains(item & ".gz") = False Then
+                        listof_xml.Add(item)
+                        sitemaps += 1
+                    End If
+                Next
+            End SyncLock
         Else
             sitemaps = -1
         End If
@@ -1051,9 +1061,14 @@ Public Class Form1
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         If listof_xml.Count > 0 Then
             If cur_threads < max_threads Then
-                cur_threads = cur_threads + 1
-                Dim url As String = listof_xml.Item(0) 'Get url from queue
-                listof_xml.RemoveAt(0)
+                SyncLock [lock]
+                    cur_threads = cur_threads + 1
+                End SyncLock
+                Dim url As String
+                SyncLock listLock
+                    url = listof_xml.Item(0) 'Get url from queue
+                    listof_xml.RemoveAt(0)
+                End SyncLock
                 Dim proxy As String = ""
                 If listof_proxies.Count > 0 Then
                     If proxy_num = listof_proxies.Count Then proxy_num = 0
@@ -1091,22 +1106,24 @@ Public Class Form1
 
         If c.html <> "" Then
             Dim locs As List(Of String) = extract_links(c.html, "(?<=<loc>)[\w\W]*?(?=</loc>)")
-            For Each item As String In locs
-                If item.ToLower.EndsWith(".xml") Or item.ToLower.EndsWith(".gz") Then
-                    If listof_all_xml.Contains(item) = False Then
-                        listof_all_xml.Add(item)
-                        listof_xml.Add(item)
-                        WriteLine("XML found: " & item, 1)
-                    End If
-                Else
-                    If listof_all_pages.Contains(item) = False Then
-                        If item.Contains("http") = True Then
-                            listof_all_pages.Add(item)
-                            scraped_url_list.Add(item)
+            SyncLock listLock
+                For Each item As String In locs
+                    If item.ToLower.EndsWith(".xml") Or item.ToLower.EndsWith(".gz") Then
+                        If listof_all_xml.Contains(item) = False Then
+                            listof_all_xml.Add(item)
+                            listof_xml.Add(item)
+                            WriteLine("XML found: " & item, 1)
+                        End If
+                    Else
+                        If listof_all_pages.Contains(item) = False Then
+                            If item.Contains("http") = True Then
+                                listof_all_pages.Add(item)
+                                scraped_url_list.Add(item)
+                            End If
                         End If
                     End If
-                End If
-            Next
+                Next
+            End SyncLock
 
         Else
             If c.response = 404 Then
