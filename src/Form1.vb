@@ -322,10 +322,10 @@ Public Class Form1
         End SyncLock
     End Sub
     ''' <summary>
-    ''' Rewrites one attribute on every matching tag. Fragments, feed:, mailto: and javascript:
-    ''' values are left alone. Root-relative values become absolute local file paths. Other values
-    ''' not containing "://" are appended to page_url. Links to other domains keep their absolute
-    ''' URL. Same-domain links are queued and made relative.
+    ''' Rewrites one attribute on every matching tag. Empty values, fragments, feed:, mailto: and
+    ''' javascript: values are left alone. Root-relative values become absolute local file paths.
+    ''' Other values not containing "://" are appended to page_url's folder. Links to other domains
+    ''' keep their absolute URL. Same-domain links are queued and made relative.
     ''' </summary>
     Private Sub FixURL(ByRef doc2 As HtmlAgilityPack.HtmlDocument, TagName As String, ParamName As String, page_url As String, rootFolder As String, AbsolutePath As String)
         Dim CaptureNewURLS As Integer = 0
@@ -340,7 +340,7 @@ Public Class Form1
                 Dim url As String = node.GetAttributeValue(ParamName, "")
 
                 'REMOVE URL?
-                If url.IndexOf("#") = 0 Or url.IndexOf("feed:") = 0 Or url.ToLower.IndexOf("mailto:") = 0 Or url.ToLower.IndexOf("javascript:") = 0 Then
+                If url = "" Or url.IndexOf("#") = 0 Or url.IndexOf("feed:") = 0 Or url.ToLower.IndexOf("mailto:") = 0 Or url.ToLower.IndexOf("javascript:") = 0 Then
                 Else
                     'FIX UP RELATIVE URLS
                     If url.IndexOf("/") = 0 Then
@@ -368,6 +368,9 @@ Public Class Form1
                             'GET RELATIVE URL
                             Dim url_path As String = removeDomain(url)
                             Dim pagepath As String = removeDomain(page_url)
+                            ' Paths with no page or asset extension are saved as a folder holding index.html.
+                            If IsAFile(pagepath) = False And IsGFX(pagepath) = False And pagepath.EndsWith("/") = False Then pagepath &= "/"
+                            If IsAFile(url_path) = False And IsGFX(url_path) = False And url_path.EndsWith("/") = False Then url_path &= "/"
                             Dim newurl As String = makerelative(Cleanpath(pagepath), Cleanpath(url_path))
                             Dim remove As String = AbsolutePath
                             node.SetAttributeValue(ParamName, newurl)
@@ -436,9 +439,10 @@ Public Class Form1
         tempbaseList.RemoveAt(tempbaseList.Count - 1)
         Dim SecondUrlFileName As String = ""
         ' A target ending in "/" links to "index.html", the same name scrape_thread saves
-        ' folder-style pages under.
+        ' folder-style pages under. Page file names change as scrape_thread saves them.
         If tempTargetList(tempTargetList.Count - 1) <> "" Then
             SecondUrlFileName = tempTargetList(tempTargetList.Count - 1)
+            If IsAFile(SecondUrlFileName) Then SecondUrlFileName = ChangeFileTypeToHTML(SecondUrlFileName).Replace("?", "-")
         Else
             SecondUrlFileName = "index.html"
         End If

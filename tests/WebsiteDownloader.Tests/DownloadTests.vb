@@ -45,12 +45,13 @@ Public Class DownloadTests
     Public Sub PageThreadSavesPagesAndRewritesLinks()
         Using site As New TestSite, f As New Form1
             site("/") = "<html><body><a href=""docs/"">Docs</a><a href=""{root}docs/"">Docs</a>" &
-                "<img src=""/img/logo.png?v=1""><a href=""http://example.org/x"">Out</a></body></html>"
+                "<img src=""/img/logo.png?v=1""><a href=""http://example.org/x"">Out</a><a name=""top""></a><script>go()</script></body></html>"
             site("/shop/item.php") = "<html><body><a href=""cart.php"">Cart</a></body></html>"
+            site("/guide") = "<html><body><a href=""faq.html"">FAQ</a><a href=""news"">News</a></body></html>"
             site("/old/") = "<p class=""code shift red"">Got an HTTP 302 response at crawl time</p>"
             site("/evil/") = "<html>outside</html>"
             Dim setfolder As String = site.Folder & "\"
-            For Each page In {"", "shop/item.php", "old/", "docs/../../../evil/"}
+            For Each page In {"", "shop/item.php", "guide", "old/", "docs/../../../evil/"}
                 Run(f, "scrape_thread", site.Root & page, site.Root, "", setfolder)
             Next
             Flush(f)
@@ -59,8 +60,13 @@ Public Class DownloadTests
             Assert.Contains("href=""docs/index.html""", index)
             Assert.Contains("src=""" & (setfolder & site.DomainName & "\img\logo.png-v=1").Replace("/", "\") & """", index)
             Assert.Contains("href=""http://example.org/x""", index)
-            Assert.Contains("href=""cart.php""", File.ReadAllText(site.Saved("shop", "item.html")))
-            Assert.Equal({site.Root & "docs/", site.Root & "shop/cart.php"}, Field(f, "scraped_url_list"))
+            Assert.Contains("<a name=""top""></a><script>go()</script>", index)
+            Assert.Contains("href=""cart.html""", File.ReadAllText(site.Saved("shop", "item.html")))
+            ' A page saved as guide/index.html links one folder up, and to news/index.html.
+            Dim guide As String = File.ReadAllText(site.Saved("guide", "index.html"))
+            Assert.Contains("href=""../faq.html""", guide)
+            Assert.Contains("href=""../news/index.html""", guide)
+            Assert.Equal({site.Root & "docs/", site.Root & "shop/cart.php", site.Root & "faq.html", site.Root & "news"}, Field(f, "scraped_url_list"))
 
             Assert.False(Directory.Exists(site.Saved("old")))
             Assert.Contains("Ignored Redirect: " & site.Root & "old/", f.RichTextBox3.Text)
