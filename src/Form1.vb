@@ -210,7 +210,7 @@ Public Class Form1
                         If IsAFile(path) = False And IsGFX(path) = False Then
                             Dim fd As String = URLtoFolderName(path)
                             If RootFolder.ToString.Length + fd.Length > 260 Then
-                                fd = fd.Substring(0, RootFolder.ToString.Length + fd.Length - 260)
+                                fd = fd.Substring(0, 260 - RootFolder.ToString.Length)
                             End If
                             If IsInsideFolder(folder, RootFolder.ToString & fd & "\") = False Then
                                 outside = True
@@ -777,7 +777,7 @@ Public Class Form1
                 If command = "D" Then b.SelectionColor = System.Drawing.Color.Black
                 If command = "S" Then ToggleBold(b)
                 If command = vbTab Then
-                    RichTextBox1.SelectedText = vbTab
+                    b.SelectedText = vbTab
                 End If
             Else
                 b.SelectedText = letter
