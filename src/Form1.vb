@@ -368,7 +368,8 @@ Public Class Form1
                             'GET RELATIVE URL
                             Dim url_path As String = removeDomain(url)
                             Dim pagepath As String = removeDomain(page_url)
-                            ' Paths with no page or asset extension are saved as a folder holding index.html.
+                            ' Paths with no page or asset extension are saved as a folder holding
+                            ' index.html.
                             If IsAFile(pagepath) = False And IsGFX(pagepath) = False And pagepath.EndsWith("/") = False Then pagepath &= "/"
                             If IsAFile(url_path) = False And IsGFX(url_path) = False And url_path.EndsWith("/") = False Then url_path &= "/"
                             Dim newurl As String = makerelative(Cleanpath(pagepath), Cleanpath(url_path))
