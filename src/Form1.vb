@@ -879,7 +879,7 @@ Public Class Form1
         Return ss
     End Function
 
-    Private Sub RichTextBox1_TextChanged(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox1.LinkClicked
+    Private Sub RichTextBox1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox1.LinkClicked
 
         If e.LinkText.ToLower.IndexOf("http") = 0 Then
             Dim year As Integer = StartYear
@@ -891,7 +891,7 @@ Public Class Form1
     ''' <summary>
     ''' Links ending in .js are not opened. Failures opening other links are ignored.
     ''' </summary>
-    Private Sub RichTextBox2_TextChanged(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox2.LinkClicked
+    Private Sub RichTextBox2_LinkClicked(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox2.LinkClicked
         If e.LinkText.ToLower.EndsWith(".js") Then
             MsgBox("Woah! This will run the javascript!")
         Else
@@ -902,7 +902,7 @@ Public Class Form1
             End Try
         End If
     End Sub
-    Private Sub RichTextBox3_TextChanged(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox3.LinkClicked
+    Private Sub RichTextBox3_LinkClicked(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox3.LinkClicked
 
         If e.LinkText.ToLower.IndexOf("http") = 0 Then
             Dim year As Integer = StartYear
