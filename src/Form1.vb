@@ -146,9 +146,8 @@ Public Class Form1
     ''' </summary>
     Private Sub scrape_thread(ByVal url_for_scraping As String, Domain As String, proxy As String, setfolder As String)
         '---------------------------------THREAD TO SAVE FILE---------------------------------------------
-        Dim url As String = url_for_scraping
         Dim c As New httpcontainer
-        c.url = url
+        c.url = url_for_scraping
         If proxy <> "" Then c.proxy = proxy
         Dim retry As Integer = 4
         WriteLine("Fetching: " & url_for_scraping, 1)
@@ -244,10 +243,6 @@ Public Class Form1
                 ElseIf IsGFX(furl) = False Then
                     FileName = "index.html"
                 Else
-                    Dim k As Integer = furl.LastIndexOf("/")
-                    If k > -1 Then
-                        Dim kk As String = furl.Substring(k + 1, furl.Length - (k + 1))
-                    End If
                     If furl.IndexOf("?") > -1 Then
                         furl = furl.Substring(0, furl.IndexOf("?"))
                     End If
@@ -260,9 +255,8 @@ Public Class Form1
 
 
                 If IsGFX(furl) = False Then
-                    Dim htmlstring As String = c.html
                     Dim doc2 As New HtmlAgilityPack.HtmlDocument()
-                    doc2.LoadHtml(htmlstring)
+                    doc2.LoadHtml(c.html)
                     FixURL(doc2, "a", "href", url_for_scraping, folder, RootFolder.ToString)
                     FixURL(doc2, "img", "src", url_for_scraping, folder, RootFolder.ToString)
                     FixURL(doc2, "script", "src", url_for_scraping, folder, RootFolder.ToString)
@@ -290,11 +284,6 @@ Public Class Form1
                             WriteLine("Ignored path: " & url_for_scraping, 3)
                         End If
                     Else
-                        Dim doc As New HtmlAgilityPack.HtmlDocument()
-                        doc.LoadHtml(c.html)
-                        Dim nodes As HtmlNodeCollection
-                        nodes = doc.DocumentNode.SelectNodes("//img")
-
                         ' Slashes are removed so the asset is saved flat in the current folder.
                         If outside OrElse IsInsideFolder(folder, RootFolder.ToString & FileName.Replace("/", "")) = False Then
                             WriteLine("Ignored path: " & url_for_scraping, 3)
@@ -373,7 +362,6 @@ Public Class Form1
                             If IsAFile(pagepath) = False And IsGFX(pagepath) = False And pagepath.EndsWith("/") = False Then pagepath &= "/"
                             If IsAFile(url_path) = False And IsGFX(url_path) = False And url_path.EndsWith("/") = False Then url_path &= "/"
                             Dim newurl As String = makerelative(Cleanpath(pagepath), Cleanpath(url_path))
-                            Dim remove As String = AbsolutePath
                             node.SetAttributeValue(ParamName, newurl)
                         End If
                     End If
@@ -414,9 +402,7 @@ Public Class Form1
     ''' One shared folder gives z = 1, so levelsup = 1 and the result is "../e/f/d.html".
     ''' </summary>
     Private Function makerelative(ByVal baseURL As String, ByVal TargetURL As String) As String
-        Dim cleanbase As String = baseURL
-
-        Dim tempbase() As String = cleanbase.Split("/")
+        Dim tempbase() As String = baseURL.Split("/")
         Dim tempbaseList As New List(Of String)
         For Each item As String In tempbase
             tempbaseList.Add(item)
@@ -751,9 +737,6 @@ Public Class Form1
             Timer_threadstarter.Start()
         End If
 
-        If newdebug.line.IndexOf("Saved") > -1 Then
-        End If
-
         Dim b As RichTextBox = RichTextBox2
         If newdebug.screen = 1 Then b = RichTextBox1
         If newdebug.screen = 3 Then b = RichTextBox3
@@ -1021,10 +1004,8 @@ Public Class Form1
     ''' </summary>
     Private Function Try_Robots_file(domain As String) As Integer
         Dim sitemaps As Integer = 0
-        Dim url As String = ""
         Dim c As New httpcontainer
-        url = domain & "robots.txt"
-        c.url = url
+        c.url = domain & "robots.txt"
         c.do_GET(c, "", "", False, False)
         If c.html <> "" Then
             SyncLock listLock
@@ -1185,7 +1166,7 @@ Public Class Form1
 
 
             Dim response As HttpWebResponse = request.GetResponse()
-            Dim stream As Stream = InlineAssignHelper(stream, response.GetResponseStream)
+            Dim stream As Stream = response.GetResponseStream
             stream = New GZipStream(stream, CompressionMode.Decompress)
             Dim sr As New StreamReader(stream, Encoding.Default)
             html = sr.ReadToEnd
@@ -1208,10 +1189,6 @@ Public Class Form1
         End Try
         c.html = html
         Return c
-    End Function
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
     End Function
 
     Private Sub RichTextBox2_TextChanged(sender As Object, e As EventArgs) Handles RichTextBox2.TextChanged
