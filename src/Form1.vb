@@ -169,9 +169,9 @@ Public Class Form1
         ' RootFolder and AbsoluteUrlFolder grow as URL segments are walked.
         Dim folder As String = RootFolder.ToString
 
-        Dim x As Integer = 0
+        Dim pageLength As Integer = 0
         If c.html <> "" Then
-            x = c.html.Length
+            pageLength = c.html.Length
             ' Archive pages recorded as 301 or 302 redirects carry this marker. They are logged
             ' and not saved.
             If c.html.IndexOf("<p class=""code shift red"">Got an HTTP 302 response at crawl time</p>") > -1 Or c.html.IndexOf("<p class=""code shift red"">Got an HTTP 301 response at crawl time</p>") > -1 Then
@@ -306,7 +306,7 @@ Public Class Form1
         End If
         '-------------------------------------------------------------------------------------------------
         SyncLock [lock]
-            total_Kbytes += x \ 1024
+            total_Kbytes += pageLength \ 1024
             cur_threads -= 1
         End SyncLock
     End Sub
@@ -519,8 +519,8 @@ Public Class Form1
         If path.EndsWith(".php") Then
             path = path.Substring(0, path.Length - 4) & ".html"
         End If
-        Dim qq As Integer = path.IndexOf("/")
-        If qq > -1 Then path = path.Substring(qq + 1, path.Length - (qq + 1))
+        Dim slash As Integer = path.IndexOf("/")
+        If slash > -1 Then path = path.Substring(slash + 1, path.Length - (slash + 1))
         Return path
     End Function
     ''' <summary>
@@ -614,8 +614,8 @@ Public Class Form1
     ''' </summary>
     Private Function IsGFX(ByVal url As String) As Boolean
         url = url.ToLower
-        Dim tr As Integer = url.IndexOf("?")
-        If tr > -1 Then url = url.Substring(0, tr)
+        Dim query As Integer = url.IndexOf("?")
+        If query > -1 Then url = url.Substring(0, query)
         If url.EndsWith(".jpg") Or url.EndsWith(".png") Or url.EndsWith(".pdf") Or url.EndsWith(".ico") Or url.EndsWith(".css") Or url.EndsWith(".tar.gz") Or url.EndsWith(".css") Or url.EndsWith(".js") Or url.EndsWith(".gif") Then
             Return True
         Else
@@ -668,9 +668,9 @@ Public Class Form1
                 Dim setfolder As String = TextBox2.Text
 
                 'Create new thread
-                Dim nd As New Thread(Sub() scrape_thread(url_for_scraping, Domain, proxy, setfolder))
-                nd.IsBackground = True
-                nd.Start()
+                Dim pageThread As New Thread(Sub() scrape_thread(url_for_scraping, Domain, proxy, setfolder))
+                pageThread.IsBackground = True
+                pageThread.Start()
             End If
 
         Else
@@ -724,9 +724,9 @@ Public Class Form1
     Private Sub output_debug_text()
         SyncLock listof_Debug
             If listof_Debug.Count > 0 Then
-                Dim path As debug_details = listof_Debug.Item(0)
+                Dim message As debug_details = listof_Debug.Item(0)
                 listof_Debug.RemoveAt(0)
-                Write_toTextbox(path)
+                Write_toTextbox(message)
             End If
         End SyncLock
     End Sub
@@ -828,7 +828,7 @@ Public Class Form1
     ''' the attempt. Returns True only after DownloadFile completes.
     ''' </summary>
     Private Function download_from_url(ByVal url As String, ByVal filename As String) As Boolean
-        Dim ss As Boolean = False
+        Dim saved As Boolean = False
         Dim retry As Boolean = False
         Do
             Try
@@ -837,12 +837,12 @@ Public Class Form1
 
                 Try
                     webclient.DownloadFile(url, filename)
-                    ss = True
+                    saved = True
                 Catch ex As Exception
                     Dim s As String = ex.ToString
                     If s.IndexOf("error: (404) Not Found") > -1 Then
                         s = "*"
-                        ss = False
+                        saved = False
                         retry = False
                     End If
                     If s.Length > 3 Then
@@ -850,7 +850,7 @@ Public Class Form1
                             retry = True
                         Else
                             retry = False
-                            ss = False
+                            saved = False
                         End If
                     End If
                 End Try
@@ -859,7 +859,7 @@ Public Class Form1
                 MsgBox("Access Denied Saving from: " & url & vbNewLine & "To: " & filename & vbNewLine & vbNewLine & ex.ToString)
             End Try
         Loop Until retry = False
-        Return ss
+        Return saved
     End Function
 
     Private Sub RichTextBox1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs) Handles RichTextBox1.LinkClicked
