@@ -768,7 +768,7 @@ Public Class Form1
             End If
         Next i
         If newline = True Then
-            b.SelectedText = Chr(13) & Chr(10)
+            b.SelectedText = vbCrLf
         End If
     End Sub
     ''' <summary>
