@@ -58,7 +58,7 @@ Partial Class Form1
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
         Me.SplitContainer3 = New System.Windows.Forms.SplitContainer()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
-        Me.Timer_1second = New System.Windows.Forms.Timer(Me.components)
+        Me.Timer_stats = New System.Windows.Forms.Timer(Me.components)
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -453,9 +453,9 @@ Partial Class Form1
         '
         Me.OpenFileDialog1.FileName = "proxies.txt"
         '
-        'Timer_1second
+        'Timer_stats
         '
-        Me.Timer_1second.Interval = 5000
+        Me.Timer_stats.Interval = 5000
         '
         'FolderBrowserDialog1
         '
@@ -516,7 +516,7 @@ Partial Class Form1
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents Timer_1second As System.Windows.Forms.Timer
+    Friend WithEvents Timer_stats As System.Windows.Forms.Timer
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents Label16 As System.Windows.Forms.Label
     Friend WithEvents Label18 As System.Windows.Forms.Label

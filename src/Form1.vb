@@ -791,7 +791,7 @@ Public Class Form1
         reg.AppID = "FD"
         reg.initstats()
 
-        Timer_1second.Start()
+        Timer_stats.Start()
         Timer1.Start()
         ' Trial and licence errors listed here show the licence panel. Any other response closes
         ' the form.
@@ -967,10 +967,10 @@ Public Class Form1
     Private Sub Label13_Click_1(sender As Object, e As EventArgs) Handles Label13.Click
         System.Diagnostics.Process.Start("http://www.squidproxies.com/billing/aff.php?aff=AFFILIATE_ID")
     End Sub
-    Private Sub Timer_1second_Tick(sender As Object, e As EventArgs) Handles Timer_1second.Tick
+    Private Sub Timer_stats_Tick(sender As Object, e As EventArgs) Handles Timer_stats.Tick
         Label18.Text = total_Kbytes.ToString("N0") & "KB"
 
-        ' Timer_1second fires every 5000 ms, so the change is divided by 5. Example: 600 KB gained
+        ' Timer_stats fires every 5000 ms, so the change is divided by 5. Example: 600 KB gained
         ' since the last tick shows as 120.00 KB/sec.
         Dim KperSec As Double = ((total_Kbytes - lasttotal_Kbytes) / 5)
         Dim URLSperSec As Double = ((total_URLs - lasttotal_URLs) / 5)
@@ -1061,7 +1061,7 @@ Public Class Form1
                     proxy = listof_proxies.Item(proxy_num)
                     proxy_num += 1
                 End If
-                Dim siteThread As New Thread(Sub() crawl_thread(url, proxy)) 'pass your parameter
+                Dim siteThread As New Thread(Sub() sitemap_thread(url, proxy)) 'pass your parameter
                 siteThread.IsBackground = True
                 siteThread.Start()
 
@@ -1075,7 +1075,7 @@ Public Class Form1
     ''' nested sitemaps, queued once through listof_all_xml. All other entries are pages, queued
     ''' once through listof_all_pages.
     ''' </summary>
-    Private Sub crawl_thread(ByVal url As String, proxy As String)
+    Private Sub sitemap_thread(ByVal url As String, proxy As String)
 
         Dim c As New httpcontainer
         Dim GZ As Boolean = False

@@ -37,9 +37,9 @@ Public Class ControlsTests
         Using f As New Form1
             SetField(f, "total_Kbytes", 600)
             SetField(f, "total_URLs", 10)
-            Fire(f, "Timer_1second_Tick")
+            Fire(f, "Timer_stats_Tick")
             Assert.Equal({"600KB", "120.00KB/sec", "10", "2URL/sec"}, {f.Label18.Text, f.Label15.Text, f.Label19.Text, f.Label22.Text})
-            Fire(f, "Timer_1second_Tick")
+            Fire(f, "Timer_stats_Tick")
             Assert.Equal("0.00KB/sec", f.Label15.Text)
         End Using
     End Sub
