@@ -348,7 +348,7 @@ Public Class Form1
                         If SameDomain(url, page_url) = False Then
                             node.SetAttributeValue(ParamName, url)
                         Else
-                            ' ReSubmitURL as shown always returns False, so the count rises by one
+                            ' ReSubmitURL always returns False, so the count rises by one
                             ' per same-domain link.
                             If ReSubmitURL(url) = True Then
                                 CaptureNewURLS += 1
