@@ -257,11 +257,11 @@ Public Class Form1
                 If IsGFX(furl) = False Then
                     Dim doc2 As New HtmlAgilityPack.HtmlDocument()
                     doc2.LoadHtml(c.html)
-                    FixURL(doc2, "a", "href", url_for_scraping, folder, RootFolder.ToString)
-                    FixURL(doc2, "img", "src", url_for_scraping, folder, RootFolder.ToString)
-                    FixURL(doc2, "script", "src", url_for_scraping, folder, RootFolder.ToString)
-                    FixURL(doc2, "link", "href", url_for_scraping, folder, RootFolder.ToString)
-                    FixURL(doc2, "iframe", "src", url_for_scraping, folder, RootFolder.ToString)
+                    FixURL(doc2, "a", "href", url_for_scraping, folder)
+                    FixURL(doc2, "img", "src", url_for_scraping, folder)
+                    FixURL(doc2, "script", "src", url_for_scraping, folder)
+                    FixURL(doc2, "link", "href", url_for_scraping, folder)
+                    FixURL(doc2, "iframe", "src", url_for_scraping, folder)
 
 
                     c.html = doc2.DocumentNode.OuterHtml
@@ -316,7 +316,7 @@ Public Class Form1
     ''' Other values not containing "://" are appended to page_url's folder. Links to other domains
     ''' keep their absolute URL. Same-domain links are queued and made relative.
     ''' </summary>
-    Private Sub FixURL(ByRef doc2 As HtmlAgilityPack.HtmlDocument, TagName As String, ParamName As String, page_url As String, rootFolder As String, AbsolutePath As String)
+    Private Sub FixURL(ByRef doc2 As HtmlAgilityPack.HtmlDocument, TagName As String, ParamName As String, page_url As String, rootFolder As String)
         Dim CaptureNewURLS As Integer = 0
 
 
