@@ -126,8 +126,8 @@ Public Class Form1
         If sitemaps < 1 Then
             ' Falls back to crawling from the home page, which seeds both the seen list and the
             ' queue.
-            If MsgBox("Could not determine any sitemap links" & vbNewLine & _
-                      "Try Crawling from the index?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            If Me.Invoke(Function() MsgBox("Could not determine any sitemap links" & vbNewLine & _
+                      "Try Crawling from the index?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
                 listof_all_pages.Add(Domain)
                 scraped_url_list.Add(Domain)
                 ' The page-thread timer is started later on the UI thread, in Write_toTextbox,
@@ -220,7 +220,7 @@ Public Class Form1
                                 RootFolder.Append(fd & "\")
                                 AbsoluteUrlFolder &= fd & "\"
                             Catch ex As Exception
-                                MsgBox("Unable to create folder:" & vbNewLine & RootFolder.ToString & fd & "\")
+                                Me.Invoke(Sub() MsgBox("Unable to create folder:" & vbNewLine & RootFolder.ToString & fd & "\"))
                             End Try
                             path = ""
                         End If
@@ -846,7 +846,7 @@ Public Class Form1
                         retry = False
                     End If
                     If s.Length > 3 Then
-                        If MsgBox("Cant save from: " & url & vbNewLine & "To: " & filename & vbNewLine & vbNewLine & ex.ToString, MsgBoxStyle.YesNo, "Retry saving file?") = MsgBoxResult.Yes Then
+                        If Me.Invoke(Function() MsgBox("Cant save from: " & url & vbNewLine & "To: " & filename & vbNewLine & vbNewLine & ex.ToString, MsgBoxStyle.YesNo, "Retry saving file?")) = MsgBoxResult.Yes Then
                             retry = True
                         Else
                             retry = False
@@ -856,7 +856,7 @@ Public Class Form1
                 End Try
             Catch ex As Exception
                 'Delete File first or access denied will block re-saving
-                MsgBox("Access Denied Saving from: " & url & vbNewLine & "To: " & filename & vbNewLine & vbNewLine & ex.ToString)
+                Me.Invoke(Sub() MsgBox("Access Denied Saving from: " & url & vbNewLine & "To: " & filename & vbNewLine & vbNewLine & ex.ToString))
             End Try
         Loop Until retry = False
         Return saved
@@ -1180,7 +1180,7 @@ Public Class Form1
                 If ex.ToString.Contains("The operation has timed out") Then
                     c.response = -100
                 Else
-                    MsgBox(ex.ToString)
+                    Me.Invoke(Sub() MsgBox(ex.ToString))
                 End If
 
             End If

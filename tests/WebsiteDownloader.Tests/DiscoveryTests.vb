@@ -42,15 +42,16 @@ Public Class DiscoveryTests
 
     <Fact>
     Public Sub WithoutSitemapsCrawlFromHomePageOnlyOnYes()
-        Using site As New TestSite, answers As New Answers("No", "Yes"), f As New Form1
+        Using site As New TestSite, answers As New Answers("OK", "No", "Yes"), f As New Form1
             site("/") = "<html><body>Home</body></html>"
+            f.Show()
             f.TextBox1.Text = site.Root
             f.TextBox2.Text = site.Folder & "\"
             Run(f, "GetListofURLS", site.Root, "")
             Assert.Equal(0, Field(f, "scraped_url_list").Count)
             Run(f, "GetListofURLS", site.Root, "")
             Flush(f)
-            Assert.Contains("Try Crawling from the index?", answers.Shown(1))
+            Assert.Contains("Try Crawling from the index?", answers.Shown(2))
             Assert.True(f.Timer_threadstarter.Enabled)
             Fire(f, "Timer_threadstarter_Tick")
             WaitFor(Function() File.Exists(site.Saved("index.html")))
